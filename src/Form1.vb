@@ -3,8 +3,8 @@ Imports System.IO
 ''' <summary>
 ''' The whole tool lives in this form, and its state is shared through form-level fields that
 ''' several handlers rebuild. lbFolder.Text is both the visible path and the working folder. Every
-''' file path is built by concatenating it with a file name, so it must end with a backslash. List
-''' item text is always a bare file name relative to it.
+''' file path is built by concatenating it with a file name, so it must end with a path separator.
+''' List item text is always a bare file name relative to it.
 ''' </summary>
 Public Class Form1
 
@@ -111,7 +111,7 @@ Public Class Form1
         ReDim Preserve CanNotMoveCollection(0)
         ReDim Preserve CanNotKillCollection(0)
 
-        lbFolder.Text = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Filing Photos", "folder path", lbFolder.Text) & "\"
+        lbFolder.Text = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Filing Photos", "folder path", lbFolder.Text) & IO.Path.DirectorySeparatorChar
 
         If lbFolder.Text = "" Then
 
@@ -162,7 +162,7 @@ L0:
         FolderBrowserDialog1.SelectedPath = lbFolder.Text
         FolderBrowserDialog1.ShowDialog()
 
-        lbFolder.Text = FolderBrowserDialog1.SelectedPath & "\"
+        lbFolder.Text = FolderBrowserDialog1.SelectedPath & IO.Path.DirectorySeparatorChar
 
 
         Dim exist As Boolean = False
@@ -186,6 +186,7 @@ L0:
 
         Call Sort_to_Order()
         Call LoadtoListedView()
+        Call TimeIntervalSelection()
 
     End Sub
 
@@ -200,6 +201,8 @@ L0:
         On Error GoTo L1
 
         iCollection = 0
+        fileCollecton = Nothing
+        dateCollection = Nothing
 
         Files = Directory.GetFiles(lbFolder.Text)
 
@@ -879,6 +882,8 @@ L0:
                             ' Writes a fresh encode of the loaded image, stamps included, rather
                             ' than a byte copy of the original.
                             img.Save(NewFile)
+                            IO.File.SetLastWriteTime(NewFile, TimeModified)
+                            IO.File.SetCreationTime(NewFile, TimeCreated)
 
                             ' Both the saved image and the preview hold the source file open; they
                             ' are released here so the move below can succeed.
@@ -921,10 +926,10 @@ L0:
 
                                         ' Adds one and restores four digits; + binds tighter than
                                         ' &, so "000" & Val + 1 joins the incremented number. 0008
-                                        ' gives 0009, 0009 gives "00" & 10 = 0010, and 0099 gives
-                                        ' 0100. From 0999 on no case matches and the serial stays
-                                        ' the same, so the next file's name already exists and the
-                                        ' batch stops there.
+                                        ' gives 0009, 0009 gives "00" & 10 = 0010, 0099 gives 0100
+                                        ' and 0999 gives 1000. From 9999 on no case matches and the
+                                        ' serial stays the same, so the next file's name already
+                                        ' exists and the batch stops there.
                                         Select Case Val(tbSNo.Text)
 
                                             Case Is < 9
@@ -933,6 +938,8 @@ L0:
                                                 tbSNo.Text = "00" & Val(tbSNo.Text) + 1
                                             Case Is < 999
                                                 tbSNo.Text = "0" & Val(tbSNo.Text) + 1
+                                            Case Is < 9999
+                                                tbSNo.Text = Val(tbSNo.Text) + 1
 
                                         End Select
 
@@ -993,6 +1000,8 @@ L0:
                                                 tbSNo.Text = "00" & Val(tbSNo.Text) + 1
                                             Case Is < 999
                                                 tbSNo.Text = "0" & Val(tbSNo.Text) + 1
+                                            Case Is < 9999
+                                                tbSNo.Text = Val(tbSNo.Text) + 1
 
                                         End Select
 

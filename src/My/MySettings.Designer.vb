@@ -73,4 +73,17 @@ Namespace My
             End Set
         End Property
     End Class
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute(),  _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute()>  _
+    Friend Module MySettingsProperty
+
+        <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")>  _
+        Friend ReadOnly Property Settings() As Global.Filing_Photos.My.MySettings
+            Get
+                Return Global.Filing_Photos.My.MySettings.Default
+            End Get
+        End Property
+    End Module
 End Namespace
