@@ -3,13 +3,13 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Starts Form1 as the program does and plays the user: a WinForms timer on the test thread
-''' answers each message box (keeping its text) and picks a folder in the Folder Browser.
+''' answers each message box with No or OK (keeping its text) and picks a folder in the Folder
+''' Browser.
 ''' Test folders lie in HOME, which the test run points at a fresh temporary folder.
 ''' </summary>
 Module Driver
 
     Public Messages As New List(Of String)
-    Public Answer As String = "No"
     Public PickFolder As String
     Dim WithEvents tmUser As Timer
 
@@ -24,7 +24,7 @@ Module Driver
                 Press(frm, "OK")
             Else
                 Messages.Add(frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm))
-                Press(frm, Answer)
+                Press(frm, "No")
             End If
         Next
     End Sub
