@@ -119,9 +119,9 @@ Public Class Form1
 
         End If
 
-        ' The saved path already ends in a backslash and one more is appended above; this
+        ' The saved path already ends in a separator and one more is appended above; this
         ' collapses the doubled separator.
-        lbFolder.Text = Replace(lbFolder.Text, "\\", "\")
+        lbFolder.Text = Replace(lbFolder.Text, IO.Path.DirectorySeparatorChar & IO.Path.DirectorySeparatorChar, IO.Path.DirectorySeparatorChar)
 
         Call Sort_to_Order()
         Call LoadtoListedView()

@@ -61,7 +61,7 @@ Public Class FormTests
         frm.Close()
 
         frm = Start()
-        Assert.StartsWith(dir & Path.DirectorySeparatorChar, frm.lbFolder.Text)
+        Assert.Equal(dir & Path.DirectorySeparatorChar, frm.lbFolder.Text)
         Assert.Equal(3, frm.ListView1.Items.Count)
         frm.Close()
     End Sub
