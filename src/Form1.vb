@@ -177,7 +177,7 @@ L0:
 
         End Try
 
-        ' Stored with its trailing backslash, which is why Form1_Load has to collapse a doubled
+        ' Stored with its trailing separator, which is why Form1_Load has to collapse a doubled
         ' one.
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Filing Photos",
                                       "folder path", lbFolder.Text)
@@ -1704,9 +1704,9 @@ L0:
     ''' stops once none are doubled.
     ''' </summary>
     Private Sub lbFolder_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbFolder.TextChanged
-        If lbFolder.Text Like "*\\*" Or lbFolder.Text Like "*\\\*" Then
-            lbFolder.Text = Replace(lbFolder.Text, "\\", "\")
-            lbFolder.Text = Replace(lbFolder.Text, "\\\", "\")
+        If lbFolder.Text Like "*" & IO.Path.DirectorySeparatorChar & IO.Path.DirectorySeparatorChar & "*" Or lbFolder.Text Like "*" & IO.Path.DirectorySeparatorChar & IO.Path.DirectorySeparatorChar & IO.Path.DirectorySeparatorChar & "*" Then
+            lbFolder.Text = Replace(lbFolder.Text, IO.Path.DirectorySeparatorChar & IO.Path.DirectorySeparatorChar, IO.Path.DirectorySeparatorChar)
+            lbFolder.Text = Replace(lbFolder.Text, IO.Path.DirectorySeparatorChar & IO.Path.DirectorySeparatorChar & IO.Path.DirectorySeparatorChar, IO.Path.DirectorySeparatorChar)
         End If
     End Sub
 

@@ -17,7 +17,9 @@ Module Driver
         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If TypeOf frm Is Filing_Photos.Form1 Then Continue For
             Dim tree As TreeView = frm.Controls.OfType(Of TreeView).FirstOrDefault()
-            If tree IsNot Nothing Then
+            If tree IsNot Nothing AndAlso PickFolder Is Nothing Then
+                frm.CancelButton.PerformClick()
+            ElseIf tree IsNot Nothing Then
                 Dim personal As TreeNode = tree.Nodes(0).Nodes(0)
                 personal.Expand()
                 tree.SelectedNode = personal.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = PickFolder)

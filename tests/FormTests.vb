@@ -58,6 +58,9 @@ Public Class FormTests
         Assert.Equal({"IMG_A.jpg Blue", "IMG_B.jpg Blue", "IMG_C.jpg Blue"}, Rows(frm))
         Assert.Equal("Total 3 files", frm.lbFileQty.Text)
         Assert.Equal("2024.03.12", frm.tbSeriesNo.Text)
+        PickFolder = Nothing
+        frm.btBrowser.PerformClick()
+        Assert.Equal(dir & Path.DirectorySeparatorChar, frm.lbFolder.Text)
         frm.Close()
 
         frm = Start()
