@@ -3,8 +3,8 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Starts Form1 as the program does and plays the user: a WinForms timer on the test thread
-''' answers each message box with No or OK (keeping its text) and picks a folder in the Folder
-''' Browser.
+''' answers each message box with No or OK (keeping its text) and picks PickFolder in the Folder
+''' Browser, or cancels it when PickFolder is Nothing.
 ''' Test folders lie in HOME, which the test run points at a fresh temporary folder.
 ''' </summary>
 Module Driver
