@@ -111,9 +111,10 @@ Public Class Form1
         ReDim Preserve CanNotMoveCollection(0)
         ReDim Preserve CanNotKillCollection(0)
 
-        lbFolder.Text = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Filing Photos", "folder path", lbFolder.Text) & IO.Path.DirectorySeparatorChar
+        lbFolder.Text = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Filing Photos", "folder path", "") & IO.Path.DirectorySeparatorChar
 
-        If lbFolder.Text = "" Then
+        ' With no saved folder only the appended separator is left.
+        If lbFolder.Text = IO.Path.DirectorySeparatorChar Then
 
             lbFolder.Text = "Please select a folder!"
 
@@ -209,7 +210,8 @@ L0:
 
         For j = 0 To UBound(Files)
             ' A file whose earlier move failed is moved now and left out of this scan; GoTo L0
-            ' jumps to the Next of the file loop.
+            ' jumps to the Next of the file loop. Once it is gone its entry is cleared, so a later
+            ' file of the same name is scanned as usual; the same holds for deletions below.
             For i = 0 To UBound(CanNotMoveCollection)
                 If Files(j) = CanNotMoveCollection(i) Then
 
@@ -218,6 +220,7 @@ L0:
                     End If
                     Dim dstpath As String = Replace(Files(j), lbFolder.Text, lbFolder.Text & "Original Files\")
                     My.Computer.FileSystem.MoveFile(Files(j), dstpath)
+                    If Not IO.File.Exists(Files(j)) Then CanNotMoveCollection(i) = Nothing
                     GoTo L0
 
                 End If
@@ -229,15 +232,16 @@ L0:
                 If Files(j) = CanNotKillCollection(m) Then
 
                     Kill(Files(j))
+                    If Not IO.File.Exists(Files(j)) Then CanNotKillCollection(m) = Nothing
                     GoTo L0
 
                 End If
 
             Next
-            ' A hyphen followed by three digits anywhere in the path marks a file as already
+            ' A hyphen followed by three digits in the file name marks a file as already
             ' renamed, since renamed names end in "-" plus a four-digit serial. A camera name such
             ' as IMG-1234.JPG matches too and is treated as renamed.
-            If Not Files(j) Like "*-###*" Then
+            If Not IO.Path.GetFileName(Files(j)) Like "*-###*" Then
                 If rbPhotos.Checked Then
                     ' The path is upper-cased so the extension test does not depend on letter
                     ' case.
@@ -391,7 +395,7 @@ L1:
 
         For j = 0 To UBound(Files)
 
-            If Files(j) Like "*-###*" Then
+            If IO.Path.GetFileName(Files(j)) Like "*-###*" Then
                 If rbPhotos.Checked Then
                     If UCase(Files(j)) Like "*.JPG" Or
                         UCase(Files(j)) Like "*.JPEG" Or
@@ -507,7 +511,7 @@ L0:
                         UCase(Files(j)) Like "*.GIF" Or
                         UCase(Files(j)) Like "*.TIF" Or
                         UCase(Files(j)) Like "*.BMP" Then
-                        If Not UCase(Files(j)) Like "*-####*" Then
+                        If Not UCase(IO.Path.GetFileName(Files(j))) Like "*-####*" Then
                             If Files(j) = rawfileCollecton(i) Then
 
                                 ListView1.View = View.Details
@@ -541,7 +545,7 @@ L0:
                         UCase(Files(j)) Like "*.MOV" Or
                         UCase(Files(j)) Like "*.AVI" Or
                         UCase(Files(j)) Like "*.WMV" Then
-                        If Not UCase(Files(j)) Like "*-####*" Then
+                        If Not UCase(IO.Path.GetFileName(Files(j))) Like "*-####*" Then
                             If Files(j) = rawfileCollecton(i) Then
 
                                 ListView1.View = View.Details
@@ -587,7 +591,7 @@ L0:
                         UCase(Files(j)) Like "*.GIF" Or
                         UCase(Files(j)) Like "*.TIF" Or
                         UCase(Files(j)) Like "*.BMP" Then
-                            If UCase(Files(j)) Like "*-####*" Then
+                            If UCase(IO.Path.GetFileName(Files(j))) Like "*-####*" Then
                                 If ReFileCollecton(i) = Files(j) Then
                                     ListView1.View = View.Details
                                     ListStr(0) = Replace(Files(j), lbFolder.Text, "")
@@ -611,7 +615,7 @@ L0:
                         UCase(Files(j)) Like "*.AVI" Or
                         UCase(Files(j)) Like "*.WMV" Then
 
-                            If UCase(Files(j)) Like "*-####*" Then
+                            If UCase(IO.Path.GetFileName(Files(j))) Like "*-####*" Then
                                 If ReFileCollecton(i) = Files(j) Then
                                     ListView1.View = View.Details
                                     ListStr(0) = Replace(Files(j), lbFolder.Text, "")
@@ -705,7 +709,7 @@ L0:
 
             ' Renamed files are shown as saved; any stamp they carry was drawn in when they were
             ' written.
-            If Not strFile Like "*-####*" Then
+            If Not IO.Path.GetFileName(strFile) Like "*-####*" Then
 
                 HSbar.Minimum = 1
                 HSbar.Maximum = 100
@@ -736,9 +740,9 @@ L0:
 
                 End Using
 
-            PictureBox1.Image = img1
-
         End If
+
+            PictureBox1.Image = img1
 
         Exit Sub
 L0:
@@ -761,7 +765,7 @@ L0:
         If Checkbox_TimeStamp.Checked = True Or CheckBox_Description.Checked = True Then
 
             ' Renamed files are returned unstamped so a stamp is never drawn twice.
-            If Not imgPath Like "*-####*" Then
+            If Not IO.Path.GetFileName(imgPath) Like "*-####*" Then
 
                 Using g As Graphics = Graphics.FromImage(img)
 
@@ -845,7 +849,7 @@ L0:
 
                 If Fls = fileCollecton(i) Then
 
-                    If Not Fls Like "*-####*" Then
+                    If Not IO.Path.GetFileName(Fls) Like "*-####*" Then
 
                         Dim NewFile As String
 
@@ -873,6 +877,7 @@ L0:
                                 Call MsgBox("This file name exists, please type a different description to make file name unique!", MsgBoxStyle.Critical)
                                 tbLocation.Focus()
 
+                                img.Dispose()
                                 Exit Sub
                             End If
 
@@ -899,6 +904,9 @@ L0:
 
                             GC.Collect()
 
+                            ' Without a renamed copy, as when the photo could not be loaded or
+                            ' saved, the original stays in the folder and the serial is not used.
+                            If Not IO.File.Exists(NewFile) Then Exit For
 
                             If Not My.Computer.FileSystem.DirectoryExists(lbFolder.Text & "Original Files") Then
                                 My.Computer.FileSystem.CreateDirectory(lbFolder.Text & "Original Files")
@@ -922,7 +930,7 @@ L0:
                                     UCase(Fls) Like "*.TIF" Or
                                     UCase(Fls) Like "*.BMP" Then
 
-                                    If Not Fls Like "*-####*" Then
+                                    If Not IO.Path.GetFileName(Fls) Like "*-####*" Then
 
                                         ' Adds one and restores four digits; + binds tighter than
                                         ' &, so "000" & Val + 1 joins the incremented number. 0008
@@ -978,8 +986,10 @@ L0:
                             Dim dstpath As String = Replace(Fls, lbFolder.Text, lbFolder.Text & "Original Files\")
 
                             ' The copy gets the new name with identical content; only then is the
-                            ' original moved away.
+                            ' original moved away. Without a copy it stays and the serial is not
+                            ' used.
                             My.Computer.FileSystem.CopyFile(Fls, NewFile)
+                            If Not IO.File.Exists(NewFile) Then Exit For
                             My.Computer.FileSystem.MoveFile(Fls, dstpath)
 
                                 If UCase(Fls) Like "*.MP4" Or
@@ -990,7 +1000,7 @@ L0:
                                     UCase(Fls) Like "*.AVI" Or
                                     UCase(Fls) Like "*.WMV" Then
 
-                                    If Not Fls Like "*-####*" Then
+                                    If Not IO.Path.GetFileName(Fls) Like "*-####*" Then
 
                                         Select Case Val(tbSNo.Text)
 
@@ -1070,10 +1080,11 @@ L0:
     ''' </summary>
     Private Function DateTaken(ByVal imagepath As String) As Date
 
+        Dim img As Image = Nothing
         Try
             Const DateTakenValue As Int32 = &H9003
 
-            Dim img As Image = New Bitmap(imagepath)
+            img = New Bitmap(imagepath)
             Dim propItem As System.Drawing.Imaging.PropertyItem =
                             img.GetPropertyItem(DateTakenValue)
             Dim dateTakenString As String =
@@ -1097,15 +1108,18 @@ L0:
             Dim Hour As Short = hhmmarr(0)
             Dim Minute As Short = hhmmarr(1)
 
-            ' Builds a month/day/year string that is converted to Date on return.
-            DateTaken = Month & "/" & Day & "/" & Year & " " & Hour & ":" & Minute
+            ' Builds the date from its parts, so the result does not depend on the culture's
+            ' date order.
+            DateTaken = New Date(Year, Month, Day, Hour, Minute, 0)
 
-            ' Releases the file held open by the Bitmap; this runs only when reading succeeded.
+            ' Releases the file held open by the Bitmap when reading succeeded; the Catch releases
+            ' it otherwise.
             img.Dispose()
             img = Nothing
             GC.Collect()
         Catch ex As Exception
 
+            If img Is Nothing = False Then img.Dispose()
             ' FileDateTime gives the last-write time, so such files keep the time they already
             ' had.
             DateTaken = FileDateTime(imagepath)
@@ -1191,10 +1205,13 @@ L0:
 
             If Not objfileinfo.Name Like "*-####*" Then
 
+                img1.Dispose()
                 img1 = imgProcess(strFile)
 
             End If
 
+            ' The previous preview is released, so its file is not left open.
+            PictureBox1.Image.Dispose()
             PictureBox1.Image = img1
 
         Else
@@ -1466,29 +1483,29 @@ L0:
         Select Case lbTimeUnit.Text
 
             Case "minutes"
-                tInterval = tbTimeInterval.Text * 60
+                tInterval = Val(tbTimeInterval.Text) * 60
                 tbSeriesNo.Text = Format(timestart, "yyyy.MM.dd HH:mm")
                 ' A colon cannot appear in a Windows file name, so 14:05 becomes 14h05.
                 tbSeriesNo.Text = Replace(tbSeriesNo.Text, ":", "h")
 
             Case "hours"
-                tInterval = tbTimeInterval.Text * 60 * 60
+                tInterval = Val(tbTimeInterval.Text) * 60 * 60
                 tbSeriesNo.Text = Format(timestart, "yyyy.MM.dd HH") & "h"
 
             Case "days"
-                tInterval = tbTimeInterval.Text * 24 * 60 * 60
+                tInterval = Val(tbTimeInterval.Text) * 24 * 60 * 60
                 tbSeriesNo.Text = Format(timestart, "yyyy.MM.dd")
 
             Case "weeks"
-                tInterval = tbTimeInterval.Text * 7 * 24 * 60 * 60
+                tInterval = Val(tbTimeInterval.Text) * 7 * 24 * 60 * 60
                 tbSeriesNo.Text = Format(timestart, "yyyy.MM.dd")
 
             Case "months"
-                tInterval = tbTimeInterval.Text * 30 * 24 * 60 * 60
+                tInterval = Val(tbTimeInterval.Text) * 30 * 24 * 60 * 60
                 tbSeriesNo.Text = Format(timestart, "yyyy.MM")
 
             Case "years"
-                tInterval = tbTimeInterval.Text * 365 * 24 * 60 * 60
+                tInterval = Val(tbTimeInterval.Text) * 365 * 24 * 60 * 60
                 tbSeriesNo.Text = Format(timestart, "yyyy")
 
         End Select

@@ -83,7 +83,7 @@ Module Driver
 
     ''' <summary>Raises a control's event as the user's mouse or keyboard would, e.g. "OnClick".</summary>
     Sub Raise(ByVal ctl As Control, ByVal handler As String, ByVal e As EventArgs)
-        GetType(Control).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(ctl, {e})
+        ctl.GetType().GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(ctl, {e})
     End Sub
 
     ''' <summary>The list rows as "name colour", top to bottom.</summary>

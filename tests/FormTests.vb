@@ -72,13 +72,21 @@ Public Class FormTests
     <Fact>
     Sub PhotosAreOrderedAndRenamedByCaptureTime()
         Dim dir As String = MakeFolder("a.jpg=2024-03-12 11:10", "b.jpg=2024-03-12 09:00", "c.jpg~2024-01-05 08:00")
+        Directory.Move(dir, dir & "-2024")
+        dir &= "-2024"
+        IO.File.WriteAllText(Path.Combine(dir, "d.jpg"), "not a photo")
+        IO.File.SetLastWriteTime(Path.Combine(dir, "d.jpg"), #1/5/2024 7:00:00 AM#)
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
         Dim frm = Open(dir)
+        Threading.Thread.CurrentThread.CurrentCulture = culture
         Assert.Equal(#3/12/2024 9:00:00 AM#, IO.File.GetLastWriteTime(Path.Combine(dir, "b.jpg")))
         Assert.Equal(#1/5/2024 8:00:00 AM#, IO.File.GetLastWriteTime(Path.Combine(dir, "c.jpg")))
-        Assert.Equal({"c.jpg Blue", "b.jpg Black", "a.jpg Black"}, Rows(frm))
+        Assert.Equal({"d.jpg Blue", "c.jpg Blue", "b.jpg Black", "a.jpg Black"}, Rows(frm))
 
         Interval(frm, "1", 5)
         frm.btConfirm.PerformClick()
+        Assert.Equal("d.jpg Blue", Rows(frm)(0))
         Assert.Equal(#1/5/2024 8:00:00 AM#, IO.File.GetLastWriteTime(Path.Combine(dir, "2024-0001.jpg")))
         Assert.Equal(#3/12/2024 9:00:00 AM#, IO.File.GetLastWriteTime(Path.Combine(dir, "2024-0002.jpg")))
         Assert.Equal(#3/12/2024 11:10:00 AM#, IO.File.GetLastWriteTime(Path.Combine(dir, "2024-0003.jpg")))
@@ -186,6 +194,8 @@ Public Class FormTests
         Assert.Equal({"It has to be a 4-digit number!", "it has to be a numner", "It has to be a number!"}, Messages.Skip(1))
         Assert.Equal("1", frm.tbTimeInterval.Text)
         Assert.Equal("days", frm.lbTimeUnit.Text)
+        Interval(frm, "", 1)
+        Assert.Equal("hours", frm.lbTimeUnit.Text)
         frm.Close()
     End Sub
 
@@ -207,6 +217,8 @@ Public Class FormTests
         frm.btConfirm.PerformClick()
         frm.ListView1.Items(2).Selected = True
         Raise(frm.ListView1, "OnClick", EventArgs.Empty)
+        Assert.True(SameStampArea(frm.PictureBox1.Image, Path.Combine(dir, frm.ListView1.Items(2).Text)))
+        Raise(frm.HSbar, "OnScroll", New ScrollEventArgs(ScrollEventType.SmallIncrement, 31))
         Assert.True(SameStampArea(frm.PictureBox1.Image, Path.Combine(dir, frm.ListView1.Items(2).Text)))
         frm.Close()
     End Sub
