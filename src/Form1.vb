@@ -1737,7 +1737,7 @@ L0:
         End If
     End Sub
 
-    Private Sub lbFolder_MouseLeave1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbFolder.MouseLeave
+    Private Sub lbFolder_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbFolder.MouseLeave
 
         lbHover.Hide()
 
@@ -1773,7 +1773,7 @@ L0:
     End Sub
 
 
-    Private Sub t1bLocation_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbLocation.MouseLeave
+    Private Sub tbLocation_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbLocation.MouseLeave
         lbHover.Hide()
         ' Restores the placeholder when left empty, so an empty description reads as none.
         If tbLocation.Text = "" Then
