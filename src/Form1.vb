@@ -8,11 +8,7 @@ Imports System.IO
 ''' </summary>
 Public Class Form1
 
-    Dim fdrNM As String
-
     Dim Files() As String
-    Dim File As String
-    Dim ptoNMs() As String
 
     ''' <summary>
     ''' Current batch: parallel arrays of full path and time, index for index. Sort_to_Order trims
@@ -38,7 +34,6 @@ Public Class Form1
     Dim rawfileCollecton() As String
     Dim rawdateCollection() As Date
 
-    Dim Pdr As System.Globalization.CultureInfo = System.Globalization.CultureInfo.InvariantCulture
     Dim iCollection As Integer
     Dim ListStr(1) As String
     Dim itm As ListViewItem
@@ -170,8 +165,7 @@ L0:
 
         Try
             If My.Computer.Registry.CurrentUser.OpenSubKey("HKEY_CURRENT_USER\Software\Filing Photos") Is Nothing Then
-                Dim postIns As Microsoft.Win32.RegistryKey = My.Computer.
-                         Registry.CurrentUser.CreateSubKey("HKEY_CURRENT_USER\Software\Filing Photos")
+                My.Computer.Registry.CurrentUser.CreateSubKey("HKEY_CURRENT_USER\Software\Filing Photos")
             End If
         Finally
             My.Computer.Registry.CurrentUser.Close()
@@ -182,8 +176,6 @@ L0:
         ' one.
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Filing Photos",
                                       "folder path", lbFolder.Text)
-
-        fdrNM = lbFolder.Text
 
         Call Sort_to_Order()
         Call LoadtoListedView()
@@ -824,11 +816,8 @@ L0:
     ''' </summary>
     Private Sub btConfirm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btConfirm.Click
 
-        Dim xx As String = 1
         Dim srcFile1 As String
         Dim ModPath As String
-
-        Dim txtLength As Integer = Len(tbSeriesNo.Text)
 
         On Error GoTo L0
 
@@ -1316,8 +1305,6 @@ L0:
         Dim j As Integer
         Dim strDeletedFile As String
         Dim strSelectedFile As String
-        Dim strFile As String
-        Dim strFilex As String
 
         If RadioButton_TileView.Checked Then
 
