@@ -1055,8 +1055,8 @@ L0:
     Public Function IsFileExisted(ByVal path As String) As Boolean
         Dim dir As String() = Directory.GetFiles(lbFolder.Text, "*.*", SearchOption.TopDirectoryOnly)
         IsFileExisted = False
-        For Each filter As String In dir
-            If filter = path Then
+        For Each Fls As String In dir
+            If Fls = path Then
                 IsFileExisted = True
                 Exit For
             End If
@@ -1080,13 +1080,13 @@ L0:
                 System.Text.Encoding.ASCII.GetString(propItem.Value)
 
             ' The first ten characters are the date, split on its colons into year, month and day.
-            Dim yyyy As String = dateTakenString.Substring(0, 10)
+            Dim yyyymmdd As String = dateTakenString.Substring(0, 10)
 
-            Dim yyyyArr() As String = yyyy.Split(":")
+            Dim yyyymmddArr() As String = yyyymmdd.Split(":")
 
-            Dim Year As Short = yyyyArr(0)
-            Dim Month As Short = yyyyArr(1)
-            Dim Day As Short = yyyyArr(2)
+            Dim Year As Short = yyyymmddArr(0)
+            Dim Month As Short = yyyymmddArr(1)
+            Dim Day As Short = yyyymmddArr(2)
 
             ' The time starts after the space at index 10. Only hour and minute are used, so
             ' seconds are dropped and photos taken within one minute get equal times.
