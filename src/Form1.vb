@@ -1704,7 +1704,7 @@ L0:
     End Sub
 
     ''' <summary>
-    ''' Keeps the folder path to single backslashes. Setting Text raises this event again, which
+    ''' Keeps the folder path to single separators. Setting Text raises this event again, which
     ''' stops once none are doubled.
     ''' </summary>
     Private Sub lbFolder_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbFolder.TextChanged
